@@ -1,0 +1,349 @@
+Imports Controlli
+Imports System.IO.Ports
+Imports System.ComponentModel
+Imports Microsoft.Win32
+Imports System.Threading
+
+<Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
+Partial Public Class Procedura_guidata
+    Inherits System.Windows.Forms.Form
+
+
+    Private cult As String
+    ''' <summary>
+    ''' Starts at 0 until assigned, so code that branches on it sees 0 first.
+    ''' </summary>
+    Private mode As Integer
+    ''' <summary>
+    ''' Starts False until set.
+    ''' </summary>
+    Private flag_test_configurazione As Boolean
+    ''' <summary>
+    ''' Public, so any code holding the form can replace it. It is Nothing until assigned.
+    ''' </summary>
+    Public inifile As String
+
+    ''' <summary>
+    ''' Nothing until an instance is assigned. Any member call on it before then throws
+    ''' NullReferenceException.
+    ''' </summary>
+    Private mCom As clsSeriale
+    ''' <summary>
+    ''' Nothing until assigned, like mCom. Accessing it before then throws.
+    ''' </summary>
+    Private mRtu As clsModbus
+
+    ''' <summary>
+    ''' Declared without bounds, so the array is Nothing until it is assigned or ReDim'd. Reading
+    ''' Length or an element before then throws.
+    ''' </summary>
+    Private tabs() As System.Windows.Forms.TabPage
+
+    ''' <summary>
+    ''' Integer fields start at 0, so 0 is the state in force before anything sets it.
+    ''' </summary>
+    Private stato As Integer
+
+    'Variabili per ricerca automatica 
+    Private ricautComs() As String
+    ''' <summary>
+    ''' These counters start at 0 and keep their last values between uses unless they are reset.
+    ''' </summary>
+    Private ricautIndCom As Integer
+    Private ricautBaud As Integer
+    Private ricautParity As Integer
+    Private ricautAddr As Integer
+
+    ''' <summary>
+    ''' Nothing until assigned.
+    ''' </summary>
+    Private sezMain As String
+
+    ''' <summary>
+    ''' The Key fields come in groups of four, numbered 1 to 4, one per input channel. Adding or
+    ''' removing a channel means changing every group and the matching numbered controls below.
+    ''' </summary>
+    Private KeyInputType1 As String
+    Private KeyInputType2 As String
+    Private KeyInputType3 As String
+    Private KeyInputType4 As String
+
+    Private KeyUnit1 As String
+    Private KeyUnit2 As String
+    Private KeyUnit3 As String
+    Private KeyUnit4 As String
+
+    Private KeyThirdWireCompensation1 As String
+    Private KeyThirdWireCompensation2 As String
+    Private KeyThirdWireCompensation3 As String
+    Private KeyThirdWireCompensation4 As String
+
+    Private KeyFrequency1 As String
+    Private KeyFrequency2 As String
+    Private KeyFrequency3 As String
+    Private KeyFrequency4 As String
+
+    Private KeyFilter1 As String
+    Private KeyFilter2 As String
+    Private KeyFilter3 As String
+    Private KeyFilter4 As String
+
+    Private KeyFailLed1 As String
+    Private KeyFailLed2 As String
+    Private KeyFailLed3 As String
+    Private KeyFailLed4 As String
+
+    Private KeyFailAction1 As String
+    Private KeyFailAction2 As String
+    Private KeyFailAction3 As String
+    Private KeyFailAction4 As String
+
+    Private KeyFailVault1 As String
+    Private KeyFailVault2 As String
+    Private KeyFailVault3 As String
+    Private KeyFailVault4 As String
+
+    ''' <summary>
+    ''' A single field, not one per channel, unlike the groups above.
+    ''' </summary>
+    Private KeyFloatingPointType As String
+
+    ''' <summary>
+    ''' These five cover the communication settings and have no per-channel counterparts.
+    ''' </summary>
+    Private keyModConfiguration As String
+    Private keyModAddr As String
+    Private keyModBaud As String
+    Private keyModParity As String
+    Private keyModResponse As String
+
+    ''' <summary>
+    ''' Declared without bounds, so this is Nothing until allocated. dimVALIS is a separate Integer
+    ''' and does not follow resizes of VALIs on its own. Code that resizes one must also update the
+    ''' other, and VALIs.Length gives the real allocated size.
+    ''' </summary>
+    Private VALIs() As Integer
+    ''' <summary>
+    ''' Starts at 0 whether or not VALIs has been allocated.
+    ''' </summary>
+    Private dimVALIS As Integer
+
+    ''' <summary>
+    ''' Nothing until assigned.
+    ''' </summary>
+    Private wkdir As String
+
+    ''' <summary>
+    ''' The four LedFail fields start at 0 until set, one per channel.
+    ''' </summary>
+    Private LedFail1 As Integer
+    Private LedFail2 As Integer
+    Private LedFail3 As Integer
+    Private LedFail4 As Integer
+
+    ''' <summary>
+    ''' Nothing until allocated, like the other unbounded arrays here.
+    ''' </summary>
+    Private ra_values() As String
+    ''' <summary>
+    ''' The ra_ counters start at 0, and ra_newAddr starts False.
+    ''' </summary>
+    Private ra_index As Integer
+    Private ra_addr As Integer
+    Private ra_addr_max As Integer
+    Private ra_total As Integer
+    Private ra_tent As Integer
+    Private ra_newAddr As Boolean
+
+    ''' <summary>
+    ''' Starts False, so the form treats itself as not offline until this is set.
+    ''' </summary>
+    Private offline As Boolean
+
+    ''' <summary>
+    ''' Starts at 0 until assigned.
+    ''' </summary>
+    Private fw As Integer
+
+    Private components As System.ComponentModel.IContainer
+
+    ''' <summary>
+    ''' WithEvents means any handler that names one of these fields in a Handles clause is bound
+    ''' through the field. Renaming or removing a field breaks those handlers. Assigning another
+    ''' control to the field moves the handlers to the new control.
+    ''' </summary>
+    Friend WithEvents TextBox5 As System.Windows.Forms.TextBox
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents TextBox6 As System.Windows.Forms.TextBox
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents Button3 As System.Windows.Forms.Button
+    Friend WithEvents Button4 As System.Windows.Forms.Button
+    Friend WithEvents Button5 As System.Windows.Forms.Button
+    Friend WithEvents TextBox7 As System.Windows.Forms.TextBox
+    Friend WithEvents Button6 As System.Windows.Forms.Button
+    Friend WithEvents Button7 As System.Windows.Forms.Button
+    ''' <summary>
+    ''' NumericUpDown.Value is a Decimal, so reading it into Integer or Single needs a conversion.
+    ''' Setting Value outside Minimum to Maximum throws ArgumentOutOfRangeException.
+    ''' </summary>
+    Friend WithEvents NumericUpDown5 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    ''' <summary>
+    ''' SelectedIndex is -1 while no item is selected, so code that uses it as an index into a list
+    ''' must handle -1.
+    ''' </summary>
+    Friend WithEvents ComboBox13 As System.Windows.Forms.ComboBox
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents ComboBox14 As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboBox15 As System.Windows.Forms.ComboBox
+    Friend WithEvents Label23 As System.Windows.Forms.Label
+    Friend WithEvents Label24 As System.Windows.Forms.Label
+    Friend WithEvents ComboBox16 As System.Windows.Forms.ComboBox
+    Friend WithEvents Label25 As System.Windows.Forms.Label
+    Friend WithEvents RichTextBox38 As System.Windows.Forms.RichTextBox
+    Friend WithEvents NumericUpDown6 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Label26 As System.Windows.Forms.Label
+    Friend WithEvents NumericUpDown7 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents PictureBox5 As System.Windows.Forms.PictureBox
+    Friend WithEvents RichTextBox39 As System.Windows.Forms.RichTextBox
+    Friend WithEvents NumericUpDown8 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Label27 As System.Windows.Forms.Label
+    Friend WithEvents NumericUpDown9 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents PictureBox6 As System.Windows.Forms.PictureBox
+    Friend WithEvents Label28 As System.Windows.Forms.Label
+    Friend WithEvents Label29 As System.Windows.Forms.Label
+    Friend WithEvents TextBox8 As System.Windows.Forms.TextBox
+    Friend WithEvents PictureBox7 As System.Windows.Forms.PictureBox
+    Friend WithEvents RichTextBox40 As System.Windows.Forms.RichTextBox
+    Friend WithEvents RichTextBox41 As System.Windows.Forms.RichTextBox
+    Friend WithEvents NumericUpDown10 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Label30 As System.Windows.Forms.Label
+    Friend WithEvents RichTextBox42 As System.Windows.Forms.RichTextBox
+    Friend WithEvents RichTextBox43 As System.Windows.Forms.RichTextBox
+    Friend WithEvents RichTextBox44 As System.Windows.Forms.RichTextBox
+    Friend WithEvents RichTextBox45 As System.Windows.Forms.RichTextBox
+    Friend WithEvents ComboBox17 As System.Windows.Forms.ComboBox
+    Friend WithEvents Label31 As System.Windows.Forms.Label
+    Friend WithEvents RichTextBox46 As System.Windows.Forms.RichTextBox
+    Friend WithEvents ComboBox18 As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboBox19 As System.Windows.Forms.ComboBox
+    Friend WithEvents RichTextBox47 As System.Windows.Forms.RichTextBox
+    Friend WithEvents TextBox9 As System.Windows.Forms.TextBox
+    Friend WithEvents PictureBox8 As System.Windows.Forms.PictureBox
+    Friend WithEvents RichTextBox48 As System.Windows.Forms.RichTextBox
+    Friend WithEvents RichTextBox49 As System.Windows.Forms.RichTextBox
+    Friend WithEvents ComboBox20 As System.Windows.Forms.ComboBox
+    Friend WithEvents RichTextBox50 As System.Windows.Forms.RichTextBox
+    Friend WithEvents RichTextBox51 As System.Windows.Forms.RichTextBox
+    Friend WithEvents RichTextBox52 As System.Windows.Forms.RichTextBox
+    Friend WithEvents ComboBox21 As System.Windows.Forms.ComboBox
+    Friend WithEvents RichTextBox53 As System.Windows.Forms.RichTextBox
+    Friend WithEvents RichTextBox54 As System.Windows.Forms.RichTextBox
+    Friend WithEvents RichTextBox55 As System.Windows.Forms.RichTextBox
+    Friend WithEvents RichTextBox56 As System.Windows.Forms.RichTextBox
+    Friend WithEvents RichTextBox57 As System.Windows.Forms.RichTextBox
+    Friend WithEvents TextBox10 As System.Windows.Forms.TextBox
+    Friend WithEvents ComboBox22 As System.Windows.Forms.ComboBox
+    Friend WithEvents RichTextBox58 As System.Windows.Forms.RichTextBox
+    Friend WithEvents ComboBox23 As System.Windows.Forms.ComboBox
+    Friend WithEvents RichTextBox59 As System.Windows.Forms.RichTextBox
+    Friend WithEvents RichTextBox60 As System.Windows.Forms.RichTextBox
+    Friend WithEvents RichTextBox61 As System.Windows.Forms.RichTextBox
+    Friend WithEvents Label32 As System.Windows.Forms.Label
+    Friend WithEvents TextBox11 As System.Windows.Forms.TextBox
+    Friend WithEvents ComboBox24 As System.Windows.Forms.ComboBox
+    Friend WithEvents RichTextBox62 As System.Windows.Forms.RichTextBox
+    Friend WithEvents RichTextBox63 As System.Windows.Forms.RichTextBox
+    Friend WithEvents TextBox12 As System.Windows.Forms.TextBox
+    Friend WithEvents RichTextBox64 As System.Windows.Forms.RichTextBox
+    Friend WithEvents NumericUpDown11 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents ComboBox25 As System.Windows.Forms.ComboBox
+    Friend WithEvents RichTextBox65 As System.Windows.Forms.RichTextBox
+    Friend WithEvents RichTextBox66 As System.Windows.Forms.RichTextBox
+    Friend WithEvents TextBox13 As System.Windows.Forms.TextBox
+    Friend WithEvents RichTextBox67 As System.Windows.Forms.RichTextBox
+    Friend WithEvents NumericUpDown12 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents RichTextBox68 As System.Windows.Forms.RichTextBox
+    Friend WithEvents ComboBox26 As System.Windows.Forms.ComboBox
+    Friend WithEvents RichTextBox69 As System.Windows.Forms.RichTextBox
+    Friend WithEvents NumericUpDown13 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents RichTextBox70 As System.Windows.Forms.RichTextBox
+    Friend WithEvents NumericUpDown14 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents RichTextBox71 As System.Windows.Forms.RichTextBox
+    Friend WithEvents ComboBox27 As System.Windows.Forms.ComboBox
+    Friend WithEvents RichTextBox72 As System.Windows.Forms.RichTextBox
+    Friend WithEvents ComboBox28 As System.Windows.Forms.ComboBox
+    Friend WithEvents RichTextBox73 As System.Windows.Forms.RichTextBox
+    Friend WithEvents RichTextBox74 As System.Windows.Forms.RichTextBox
+    Friend WithEvents RichTextBox25 As System.Windows.Forms.RichTextBox
+    Friend WithEvents btnIndietro As System.Windows.Forms.Button
+    Friend WithEvents btnAvanti As System.Windows.Forms.Button
+    ''' <summary>
+    ''' Windows Forms timers raise Tick on the UI thread. Handlers can touch controls directly, but
+    ''' a handler that blocks, for example while waiting on a serial reply, freezes the whole form
+    ''' until it returns. Ticks do not run concurrently with each other on that thread.
+    ''' </summary>
+    Friend WithEvents Timer3 As System.Windows.Forms.Timer
+    ''' <summary>
+    ''' Runs on the UI thread, like Timer3.
+    ''' </summary>
+    Friend WithEvents Timer4 As System.Windows.Forms.Timer
+    Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
+    Friend WithEvents FileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EsciToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents InformazioniToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HelpToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Label38 As System.Windows.Forms.Label
+    Friend WithEvents Label39 As System.Windows.Forms.Label
+    Friend WithEvents btnHelp As System.Windows.Forms.Button
+    Friend WithEvents txtStato As System.Windows.Forms.TextBox
+    Friend WithEvents LinguaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ButtonHome As System.Windows.Forms.Button
+    Friend WithEvents ControllaAggiornamentoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    ''' <summary>
+    ''' These tab pages, group boxes and track bars are types from the Controlli namespace, not the
+    ''' standard Windows Forms ones.
+    ''' </summary>
+    Friend WithEvents TabPage13 As Controlli.DratefenTabPage
+    Friend WithEvents TabPage14 As Controlli.DratefenTabPage
+    Friend WithEvents TabPage15 As Controlli.DratefenTabPage
+    Friend WithEvents GroupBox17 As Controlli.DratefenGroupBox
+    Friend WithEvents GroupBox18 As Controlli.DratefenGroupBox
+    Friend WithEvents TabPage16 As Controlli.DratefenTabPage
+    Friend WithEvents GroupBox19 As Controlli.DratefenGroupBox
+    Friend WithEvents TabPage17 As Controlli.DratefenTabPage
+    Friend WithEvents TrackBar1 As Controlli.DratefenTrackBar
+    Friend WithEvents TabPage18 As Controlli.DratefenTabPage
+    Friend WithEvents GroupBox20 As Controlli.DratefenGroupBox
+    Friend WithEvents GroupBox21 As Controlli.DratefenGroupBox
+    Friend WithEvents TabPage19 As Controlli.DratefenTabPage
+    Friend WithEvents GroupBox22 As Controlli.DratefenGroupBox
+    Friend WithEvents TabPage20 As Controlli.DratefenTabPage
+    Friend WithEvents GroupBox23 As Controlli.DratefenGroupBox
+    Friend WithEvents GroupBox24 As Controlli.DratefenGroupBox
+    Friend WithEvents TrackBar2 As Controlli.DratefenTrackBar
+    Friend WithEvents TabPage21 As Controlli.DratefenTabPage
+    Friend WithEvents GroupBox25 As Controlli.DratefenGroupBox
+    Friend WithEvents GroupBox26 As Controlli.DratefenGroupBox
+    Friend WithEvents TabPage22 As Controlli.DratefenTabPage
+    Friend WithEvents GroupBox27 As Controlli.DratefenGroupBox
+    Friend WithEvents GroupBox28 As Controlli.DratefenGroupBox
+    Friend WithEvents TabPage23 As Controlli.DratefenTabPage
+    Friend WithEvents GroupBox29 As Controlli.DratefenGroupBox
+    Friend WithEvents GroupBox30 As Controlli.DratefenGroupBox
+    Friend WithEvents GroupBox31 As Controlli.DratefenGroupBox
+    Friend WithEvents GroupBox32 As Controlli.DratefenGroupBox
+    Friend WithEvents GroupBox33 As Controlli.DratefenGroupBox
+    ''' <summary>
+    ''' Runs on the UI thread, like the other timers.
+    ''' </summary>
+    Friend WithEvents Timer2 As System.Windows.Forms.Timer
+    Friend WithEvents FileToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ExitToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents LinguaToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents InformazioniToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HelpToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ControllaAggiornamentoToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+End Class
