@@ -11,25 +11,25 @@ Partial Class Procedura_guidata
     Friend WithEvents btnOffline As System.Windows.Forms.Button
     Friend WithEvents btnRicercaAut As System.Windows.Forms.Button
     Friend WithEvents PictureBox3 As System.Windows.Forms.PictureBox
-    Friend WithEvents TabPage35 As EasyZ4RTD2.DratefenTabPage
+    Friend WithEvents TabPage35 As Controlli.DratefenTabPage
     Friend WithEvents Label124 As System.Windows.Forms.Label
     Friend WithEvents Label_versione As System.Windows.Forms.Label
     Friend WithEvents Label123 As System.Windows.Forms.Label
-    Friend WithEvents TabControl1 As EasyZ4RTD2.DratefenTabControl
+    Friend WithEvents TabControl1 As Controlli.DratefenTabControl
     Friend WithEvents Label105 As System.Windows.Forms.Label
     Friend WithEvents Label99 As System.Windows.Forms.Label
-    Friend WithEvents DratefenGroupBox18 As EasyZ4RTD2.DratefenGroupBox
+    Friend WithEvents DratefenGroupBox18 As Controlli.DratefenGroupBox
     Friend WithEvents Label115 As System.Windows.Forms.Label
     Friend WithEvents btnRicercaMan As System.Windows.Forms.Button
     Friend WithEvents Label116 As System.Windows.Forms.Label
-    Friend WithEvents TabPage9 As EasyZ4RTD2.DratefenTabPage
+    Friend WithEvents TabPage9 As Controlli.DratefenTabPage
     Friend WithEvents Label89 As System.Windows.Forms.Label
     Friend WithEvents ComboBoxNewParity As System.Windows.Forms.ComboBox
     Friend WithEvents Label119 As System.Windows.Forms.Label
-    Friend WithEvents GroupBox43 As EasyZ4RTD2.DratefenGroupBox
+    Friend WithEvents GroupBox43 As Controlli.DratefenGroupBox
     Friend WithEvents Label148 As System.Windows.Forms.Label
     Friend WithEvents cmbMBon As System.Windows.Forms.ComboBox
-    Friend WithEvents TabPage10 As EasyZ4RTD2.DratefenTabPage
+    Friend WithEvents TabPage10 As Controlli.DratefenTabPage
     Friend WithEvents Label152 As System.Windows.Forms.Label
     Friend WithEvents Label162 As System.Windows.Forms.Label
     Friend WithEvents Label166 As System.Windows.Forms.Label
@@ -59,7 +59,7 @@ Partial Class Procedura_guidata
     Friend WithEvents PictureBox9 As System.Windows.Forms.PictureBox
     Friend WithEvents TextBoxResistenzaFilo1 As System.Windows.Forms.TextBox
     Friend WithEvents Label2 As System.Windows.Forms.Label
-    Friend WithEvents DratefenGroupBox1 As EasyZ4RTD2.DratefenGroupBox
+    Friend WithEvents DratefenGroupBox1 As Controlli.DratefenGroupBox
     Friend WithEvents LabelBaud As System.Windows.Forms.Label
     Friend WithEvents LabelAddr As System.Windows.Forms.Label
     Friend WithEvents picSwitchAddr3 As System.Windows.Forms.PictureBox

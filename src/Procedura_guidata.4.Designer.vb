@@ -11,17 +11,17 @@ Partial Class Procedura_guidata
     Friend WithEvents NumericUpDownForzaturaVal4 As System.Windows.Forms.NumericUpDown
     Friend WithEvents ComboBoxComportamentoGuasto4 As System.Windows.Forms.ComboBox
     Friend WithEvents Label88 As System.Windows.Forms.Label
-    Friend WithEvents gboxIN3 As EasyZ4RTD2.DratefenGroupBox
-    Friend WithEvents DratefenGroupBox10 As EasyZ4RTD2.DratefenGroupBox
+    Friend WithEvents gboxIN3 As Controlli.DratefenGroupBox
+    Friend WithEvents DratefenGroupBox10 As Controlli.DratefenGroupBox
     Friend WithEvents TextBox4 As System.Windows.Forms.TextBox
     Friend WithEvents Label62 As System.Windows.Forms.Label
     Friend WithEvents TextBox14 As System.Windows.Forms.TextBox
     Friend WithEvents Label68 As System.Windows.Forms.Label
     Friend WithEvents TextBox15 As System.Windows.Forms.TextBox
     Friend WithEvents Label69 As System.Windows.Forms.Label
-    Friend WithEvents gboxIN2 As EasyZ4RTD2.DratefenGroupBox
-    Friend WithEvents gboxIN4 As EasyZ4RTD2.DratefenGroupBox
-    Friend WithEvents DratefenGroupBox13 As EasyZ4RTD2.DratefenGroupBox
+    Friend WithEvents gboxIN2 As Controlli.DratefenGroupBox
+    Friend WithEvents gboxIN4 As Controlli.DratefenGroupBox
+    Friend WithEvents DratefenGroupBox13 As Controlli.DratefenGroupBox
     Friend WithEvents TextBox16 As System.Windows.Forms.TextBox
     Friend WithEvents Label70 As System.Windows.Forms.Label
     Friend WithEvents TextBox17 As System.Windows.Forms.TextBox

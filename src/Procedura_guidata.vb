@@ -346,4 +346,111 @@ Partial Public Class Procedura_guidata
     Friend WithEvents InformazioniToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents HelpToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ControllaAggiornamentoToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Private testi As New Dictionary(Of String, String)
+    Private ReadOnly cartella As String = Path.GetDirectoryName(GetType(Procedura_guidata).Assembly.Location)
+    Friend ReadOnly versione As Version = GetType(Procedura_guidata).Assembly.GetName().Version
+
+    Private Sub Procedura_guidata_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        tabs = {TabPage35, TabPage30, TabPage31, TabPage1, TabPage27, TabPage28, TabPage2, TabPage3, TabPage4, TabPage9, TabPage29, TabPage26, TabPage10, TabPage33}
+        Dim chiave = Registry.CurrentUser.CreateSubKey("Software\EasyZ4RTD2")
+        cult = chiave.GetValue("cult", "it")
+        wkdir = chiave.GetValue("wkdir", Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments))
+        For Each c In {ComboBoxTipo1, ComboBoxTipo2, ComboBoxTipo3, ComboBoxTipo4}
+            c.Items.AddRange({"Pt100", "Pt500", "Pt1000", "Ni100", "Ni1000"})
+        Next
+        For Each c In {ComboBoxUnitaMisura1, ComboBoxUnitaMisura2, ComboBoxUnitaMisura3, ComboBoxUnitaMisura4}
+            c.Items.AddRange({"°C", "°F"})
+        Next
+        For Each c In {ComboBoxFiltraggio1, ComboBoxFiltraggio2, ComboBoxFiltraggio3, ComboBoxFiltraggio4}
+            c.Items.AddRange({"0", "1", "2", "3", "4", "5", "6"})
+        Next
+        For Each c In {cmbModbusBaud, ComboBoxNewBaud}
+            c.Items.AddRange({"9600", "19200", "38400", "57600"})
+        Next
+        ComboBoxReiezioneFreqRete.Items.AddRange({"50 Hz", "60 Hz"})
+        cmbModbusCom.Items.AddRange(SerialPort.GetPortNames())
+        ApplicaLingua(cult)
+        MostraPagina(0)
+    End Sub
+
+    Friend Sub ApplicaLingua(lingua As String)
+        cult = lingua
+        For Each riga In File.ReadAllLines(Path.Combine(cartella, "Lingue", lingua & ".txt"))
+            Dim i = riga.IndexOf("="c)
+            If i < 0 Then Continue For
+            Dim testo = riga.Substring(i + 1).Replace("\n", vbCrLf)
+            For Each nome In riga.Substring(0, i).Split(","c)
+                testi(nome) = testo
+                Dim p = Me.GetType().GetProperty(nome, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+                If p Is Nothing Then Continue For
+                Dim c = p.GetValue(Me)
+                If TypeOf c Is ComboBox Then
+                    Dim scelta = c.SelectedIndex
+                    c.Items.Clear()
+                    c.Items.AddRange(testo.Split("|"c))
+                    c.SelectedIndex = scelta
+                Else
+                    c.Text = testo
+                End If
+            Next
+        Next
+        Label_versione.Text &= " " & versione.ToString()
+    End Sub
+
+    Private Sub MostraPagina(n As Integer)
+        stato = n
+        TabControl1.TabPages.Clear()
+        TabControl1.TabPages.Add(tabs(n))
+        btnIndietro.Enabled = n > 0
+        btnAvanti.Enabled = n = 0 OrElse n = 3 OrElse (n >= 6 AndAlso n <= 10)
+    End Sub
+
+    Private Sub btnAvanti_Click(sender As Object, e As EventArgs) Handles btnAvanti.Click
+        Select Case stato
+            Case 0
+                MostraPagina(1)
+            Case 3
+                MostraPagina(4)
+            Case 9
+                MostraPagina(If(offline, 11, 10))
+            Case 6, 7, 8, 10
+                MostraPagina(stato + 1)
+        End Select
+    End Sub
+
+    Private Sub btnIndietro_Click(sender As Object, e As EventArgs) Handles btnIndietro.Click
+        Dim precedente = {0, 0, 1, 1, 1, 4, 4, 6, 7, 8, 9, 10, 11, 4}(stato)
+        If stato = 6 AndAlso mode = 2 Then precedente = 5
+        If stato = 11 AndAlso offline Then precedente = 9
+        MostraPagina(precedente)
+    End Sub
+
+    Private Sub ButtonHome_Click(sender As Object, e As EventArgs) Handles ButtonHome.Click
+        MostraPagina(0)
+    End Sub
+
+    Private Sub btnRicercaMan_Click(sender As Object, e As EventArgs) Handles btnRicercaMan.Click
+        MostraPagina(3)
+    End Sub
+
+    Private Sub btnModCfg_Click(sender As Object, e As EventArgs) Handles btnModCfg.Click
+        mode = 2
+        MostraPagina(5)
+    End Sub
+
+    Private Sub btnChangeCfg_Click(sender As Object, e As EventArgs) Handles btnChangeCfg.Click
+        MostraPagina(6)
+    End Sub
+
+    Private Sub ButtonTornaMenuCfg_Click(sender As Object, e As EventArgs) Handles ButtonTornaMenuCfg.Click
+        MostraPagina(4)
+    End Sub
+
+    Private Sub btnSendMultipleStrum_Click(sender As Object, e As EventArgs) Handles btnSendMultipleStrum.Click
+        MostraPagina(12)
+    End Sub
+
+    Private Sub EsciToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles EsciToolStripMenuItem.Click
+        Close()
+    End Sub
 End Class

@@ -1,0 +1,17 @@
+Namespace Global.Controlli
+    Public Class DratefenTabControl
+        Inherits TabControl
+    End Class
+
+    Public Class DratefenTabPage
+        Inherits TabPage
+    End Class
+
+    Public Class DratefenGroupBox
+        Inherits GroupBox
+    End Class
+
+    Public Class DratefenTrackBar
+        Inherits TrackBar
+    End Class
+End Namespace

@@ -1,0 +1,2 @@
+Public Class clsModbus
+End Class

@@ -1,0 +1,2 @@
+Public Class clsSeriale
+End Class
