@@ -369,7 +369,11 @@ Partial Public Class Procedura_guidata
         Next
         ComboBoxReiezioneFreqRete.Items.AddRange({"50 Hz", "60 Hz"})
         cmbModbusCom.Items.AddRange(SerialPort.GetPortNames())
+        If cmbModbusCom.Items.Count > 0 Then cmbModbusCom.SelectedIndex = 0
+        cmbModbusBaud.SelectedIndex = 0
+        mCom = New clsSeriale()
         ApplicaLingua(cult)
+        cmbModbusParity.SelectedIndex = 0
         MostraPagina(0)
     End Sub
 
@@ -403,6 +407,72 @@ Partial Public Class Procedura_guidata
         TabControl1.TabPages.Add(tabs(n))
         btnIndietro.Enabled = n > 0
         btnAvanti.Enabled = n = 0 OrElse n = 3 OrElse (n >= 6 AndAlso n <= 10)
+        btnTestCfg.Enabled = Not offline
+        btnLoadStrum.Enabled = Not offline
+        If n <> 2 Then Timer2.Stop()
+    End Sub
+
+    Private Shared ReadOnly bauds() As Integer = {9600, 19200, 38400, 57600}
+    Private Shared ReadOnly parita() As Parity = {Parity.None, Parity.Even, Parity.Odd}
+
+    Private Function Connetti(porta As String, baud As Integer, par As Integer, indirizzo As Integer) As Boolean
+        Dim valori() As Integer = Nothing
+        mRtu = New clsModbus(mCom, indirizzo)
+        If Not mRtu.LeggiRegistri(0, 1, valori) Then Return False
+        fw = valori(0)
+        offline = False
+        txtStato.Text = String.Format(testi("msgConnesso"), porta, bauds(baud), cmbModbusParity.Items(par), indirizzo, fw)
+        Return True
+    End Function
+
+    Private Sub btnRicercaAut_Click(sender As Object, e As EventArgs) Handles btnRicercaAut.Click
+        ricautComs = SerialPort.GetPortNames()
+        ricautIndCom = 0
+        ricautBaud = 0
+        ricautParity = 0
+        ricautAddr = 1
+        pBarRicercaAut.Value = 0
+        pBarRicercaAut.Maximum = Math.Max(1, ricautComs.Length * 4 * 3 * 247)
+        MostraPagina(2)
+        Timer2.Start()
+    End Sub
+
+    Private Sub Timer2_Tick(sender As Object, e As EventArgs) Handles Timer2.Tick
+        If ricautIndCom >= ricautComs.Length Then
+            MostraPagina(1)
+            txtStato.Text = testi("msgNessunaRisposta")
+            Return
+        End If
+        Dim porta = ricautComs(ricautIndCom)
+        Label106.Text = String.Format(testi("msgProva"), porta, bauds(ricautBaud), cmbModbusParity.Items(ricautParity), ricautAddr)
+        If Not mCom.Apri(porta, bauds(ricautBaud), parita(ricautParity)) Then
+            ricautAddr = 247
+            ricautParity = 2
+            ricautBaud = 3
+        ElseIf Connetti(porta, ricautBaud, ricautParity, ricautAddr) Then
+            MostraPagina(4)
+            Return
+        End If
+        ricautAddr += 1
+        If ricautAddr > 247 Then ricautAddr = 1 : ricautParity += 1
+        If ricautParity > 2 Then ricautParity = 0 : ricautBaud += 1
+        If ricautBaud > 3 Then ricautBaud = 0 : ricautIndCom += 1
+        pBarRicercaAut.Value = Math.Min(pBarRicercaAut.Maximum, ((ricautIndCom * 4 + ricautBaud) * 3 + ricautParity) * 247 + ricautAddr - 1)
+    End Sub
+
+    Private Sub btnStopRicAut_Click(sender As Object, e As EventArgs) Handles btnStopRicAut.Click
+        MostraPagina(1)
+    End Sub
+
+    Private Sub btnOffline_Click(sender As Object, e As EventArgs) Handles btnOffline.Click
+        offline = True
+        mCom.Chiudi()
+        MostraPagina(4)
+        txtStato.Text = testi("msgOffline")
+    End Sub
+
+    Private Sub Procedura_guidata_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+        mCom.Chiudi()
     End Sub
 
     Private Sub btnAvanti_Click(sender As Object, e As EventArgs) Handles btnAvanti.Click
@@ -410,7 +480,12 @@ Partial Public Class Procedura_guidata
             Case 0
                 MostraPagina(1)
             Case 3
-                MostraPagina(4)
+                If mCom.Apri(cmbModbusCom.Text, bauds(cmbModbusBaud.SelectedIndex), parita(cmbModbusParity.SelectedIndex)) AndAlso
+                    Connetti(cmbModbusCom.Text, cmbModbusBaud.SelectedIndex, cmbModbusParity.SelectedIndex, numModbusAddr.Value) Then
+                    MostraPagina(4)
+                Else
+                    txtStato.Text = testi("msgNessunaRisposta")
+                End If
             Case 9
                 MostraPagina(If(offline, 11, 10))
             Case 6, 7, 8, 10

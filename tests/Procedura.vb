@@ -2,6 +2,7 @@ Public Class Procedura
     Implements IDisposable
 
     Protected ReadOnly f As New EasyZ4RTD2.Procedura_guidata()
+    Private strumento As Process
 
     Public Sub New()
         f.Show()
@@ -12,7 +13,38 @@ Public Class Procedura
         Return f.TabControl1.SelectedTab
     End Function
 
+    Protected Sub AvviaStrumento(argomenti As String)
+        FermaStrumento()
+        strumento = Process.Start(New ProcessStartInfo("mono", $"""{Environ("STRUMENTO_EXE")}"" ""{Environ("STRUMENTO_PORTA")}"" {argomenti}") With {.UseShellExecute = False})
+        Threading.Thread.Sleep(1500)
+    End Sub
+
+    Protected Sub FermaStrumento()
+        If strumento Is Nothing Then Return
+        strumento.Kill()
+        strumento.WaitForExit()
+        strumento = Nothing
+    End Sub
+
+    Protected Sub Attendi(condizione As Func(Of Boolean), Optional secondi As Integer = 20)
+        Dim fine = Date.Now.AddSeconds(secondi)
+        While Not condizione() AndAlso Date.Now < fine
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        End While
+        Assert.True(condizione())
+    End Sub
+
+    Protected Sub Connetti(indirizzo As Integer)
+        f.btnAvanti.PerformClick()
+        f.btnRicercaMan.PerformClick()
+        f.cmbModbusCom.Text = "/dev/ttyUSB0"
+        f.numModbusAddr.Value = indirizzo
+        f.btnAvanti.PerformClick()
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
+        FermaStrumento()
         f.Close()
         f.Dispose()
     End Sub
