@@ -372,6 +372,22 @@ Partial Public Class Procedura_guidata
         If cmbModbusCom.Items.Count > 0 Then cmbModbusCom.SelectedIndex = 0
         cmbModbusBaud.SelectedIndex = 0
         mCom = New clsSeriale()
+        For Each campo In Me.GetType().GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+            If campo.Name.StartsWith("key", StringComparison.OrdinalIgnoreCase) Then campo.SetValue(Me, campo.Name.Substring(3))
+        Next
+        sezMain = "MAIN"
+        dimVALIS = 39
+        ReDim VALIs(dimVALIS - 1)
+        chiavi = {Nothing, keyModAddr, keyModBaud, keyModParity, keyModResponse, keyModConfiguration, KeyFloatingPointType,
+            KeyInputType1, KeyUnit1, KeyThirdWireCompensation1, KeyFrequency1, KeyFilter1, KeyFailLed1, KeyFailAction1, KeyFailVault1,
+            KeyInputType2, KeyUnit2, KeyThirdWireCompensation2, KeyFrequency2, KeyFilter2, KeyFailLed2, KeyFailAction2, KeyFailVault2,
+            KeyInputType3, KeyUnit3, KeyThirdWireCompensation3, KeyFrequency3, KeyFilter3, KeyFailLed3, KeyFailAction3, KeyFailVault3,
+            KeyInputType4, KeyUnit4, KeyThirdWireCompensation4, KeyFrequency4, KeyFilter4, KeyFailLed4, KeyFailAction4, KeyFailVault4}
+        campi = {Nothing, NumericUpDownModbusNewAddr, ComboBoxNewBaud, ComboBoxNewParity, NumericUpDownModbusDelayResponse, cmbMBon, ComboBoxTipoFloatingPoint,
+            ComboBoxTipo1, ComboBoxUnitaMisura1, ComboBoxCompensazioneTerzoFilo1, ComboBoxReiezioneFreqRete, ComboBoxFiltraggio1, Nothing, ComboBoxComportamentoGuasto1, NumericUpDownForzaturaVal1,
+            ComboBoxTipo2, ComboBoxUnitaMisura2, ComboBoxCompensazioneTerzoFilo2, ComboBoxReiezioneFreqRete, ComboBoxFiltraggio2, Nothing, ComboBoxComportamentoGuasto2, NumericUpDownForzaturaVal2,
+            ComboBoxTipo3, ComboBoxUnitaMisura3, ComboBoxCompensazioneTerzoFilo3, ComboBoxReiezioneFreqRete, ComboBoxFiltraggio3, Nothing, ComboBoxComportamentoGuasto3, NumericUpDownForzaturaVal3,
+            ComboBoxTipo4, ComboBoxUnitaMisura4, ComboBoxCompensazioneTerzoFilo4, ComboBoxReiezioneFreqRete, ComboBoxFiltraggio4, Nothing, ComboBoxComportamentoGuasto4, NumericUpDownForzaturaVal4}
         ApplicaLingua(cult)
         cmbModbusParity.SelectedIndex = 0
         MostraPagina(0)
@@ -399,6 +415,153 @@ Partial Public Class Procedura_guidata
             Next
         Next
         Label_versione.Text &= " " & versione.ToString()
+        Interruttori(Nothing, Nothing)
+    End Sub
+
+    Private chiavi() As String
+    Private campi() As Object
+
+    Private Sub VALIsInPagine()
+        For r = 1 To dimVALIS - 1
+            If TypeOf campi(r) Is ComboBox Then
+                campi(r).SelectedIndex = VALIs(r)
+            ElseIf campi(r) IsNot Nothing Then
+                campi(r).Value = If(VALIs(r) > 32767, VALIs(r) - 65536, VALIs(r))
+            End If
+        Next
+        LedFail1 = VALIs(12)
+        LedFail2 = VALIs(20)
+        LedFail3 = VALIs(28)
+        LedFail4 = VALIs(36)
+    End Sub
+
+    Private Sub PagineInVALIs()
+        For r = 1 To dimVALIS - 1
+            If TypeOf campi(r) Is ComboBox Then
+                VALIs(r) = campi(r).SelectedIndex
+            ElseIf campi(r) IsNot Nothing Then
+                VALIs(r) = campi(r).Value
+            End If
+        Next
+        VALIs(12) = LedFail1
+        VALIs(20) = LedFail2
+        VALIs(28) = LedFail3
+        VALIs(36) = LedFail4
+    End Sub
+
+    Private Sub btnNuovaCfg_Click(sender As Object, e As EventArgs) Handles btnNuovaCfg.Click
+        mode = 1
+        ReDim VALIs(dimVALIS - 1)
+        VALIs(0) = fw
+        VALIs(1) = 1
+        VALIs(5) = 1
+        For n = 0 To 3
+            VALIs(9 + 8 * n) = 1
+            VALIs(12 + 8 * n) = 1
+        Next
+        VALIsInPagine()
+        MostraPagina(6)
+    End Sub
+
+    Private Sub ComboBoxComportamentoGuasto_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBoxComportamentoGuasto1.SelectedIndexChanged,
+            ComboBoxComportamentoGuasto2.SelectedIndexChanged, ComboBoxComportamentoGuasto3.SelectedIndexChanged, ComboBoxComportamentoGuasto4.SelectedIndexChanged
+        NumericUpDownForzaturaVal1.Enabled = ComboBoxComportamentoGuasto1.SelectedIndex = 2
+        NumericUpDownForzaturaVal2.Enabled = ComboBoxComportamentoGuasto2.SelectedIndex = 2
+        NumericUpDownForzaturaVal3.Enabled = ComboBoxComportamentoGuasto3.SelectedIndex = 2
+        NumericUpDownForzaturaVal4.Enabled = ComboBoxComportamentoGuasto4.SelectedIndex = 2
+    End Sub
+
+    Private Sub Interruttori(sender As Object, e As EventArgs) Handles NumericUpDownModbusNewAddr.ValueChanged, ComboBoxNewBaud.SelectedIndexChanged
+        Dim codice = (Math.Max(0, ComboBoxNewBaud.SelectedIndex) << 8) Or CInt(NumericUpDownModbusNewAddr.Value)
+        Dim interruttori = {picSwitchAddr1, picSwitchAddr2, picSwitchAddr3, picSwitchAddr4, picSwitchAddr5, picSwitchAddr6, picSwitchAddr7, picSwitchAddr8, picSwitchAddr9, picSwitchAddr10}
+        For i = 0 To 9
+            interruttori(i).BackColor = If(((codice >> (9 - i)) And 1) = 1, Color.Black, Color.White)
+        Next
+        LabelBaud.Text = String.Format(testi("msgSwitchBaud"), ComboBoxNewBaud.Text)
+        LabelAddr.Text = String.Format(testi("msgSwitchAddr"), NumericUpDownModbusNewAddr.Value)
+    End Sub
+
+    Private Sub btnLoadStrum_Click(sender As Object, e As EventArgs) Handles btnLoadStrum.Click
+        Dim valori() As Integer = Nothing
+        pBar2.Value = 0
+        For r = 0 To dimVALIS - 1 Step 13
+            If Not mRtu.LeggiRegistri(r, 13, valori) Then
+                txtStato.Text = testi("msgErroreLettura")
+                Return
+            End If
+            Array.Copy(valori, 0, VALIs, r, 13)
+            pBar2.Value = r + 13
+        Next
+        fw = VALIs(0)
+        VALIsInPagine()
+        MostraPagina(6)
+    End Sub
+
+    Private Function ScriviConfigurazione(barra As ProgressBar) As Boolean
+        barra.Value = 0
+        For Each blocco In {({5, 17}), ({22, 17}), ({1, 4})}
+            If Not mRtu.ScriviRegistri(blocco(0), VALIs.Skip(blocco(0)).Take(blocco(1)).ToArray()) Then Return False
+            barra.Value += blocco(1)
+        Next
+        mCom.Imposta(bauds(VALIs(2)), parita(VALIs(3)))
+        mRtu.Indirizzo = VALIs(1)
+        Return True
+    End Function
+
+    Private Sub btnSendStrum_Click(sender As Object, e As EventArgs) Handles btnSendStrum.Click
+        PagineInVALIs()
+        txtStato.Text = testi(If(ScriviConfigurazione(pBar3), "msgInviato", "msgErroreScrittura"))
+    End Sub
+
+    Private Sub Ricorda(nome As String)
+        inifile = nome
+        wkdir = Path.GetDirectoryName(nome)
+        Registry.CurrentUser.CreateSubKey("Software\EasyZ4RTD2").SetValue("wkdir", wkdir)
+    End Sub
+
+    Friend Sub CaricaFile(nome As String)
+        Try
+            Dim sezione = New IniParser.FileIniDataParser().ReadFile(nome)(sezMain)
+            Dim nuovi(dimVALIS - 1) As Integer
+            nuovi(0) = fw
+            For r = 1 To dimVALIS - 1
+                nuovi(r) = Integer.Parse(sezione(chiavi(r)))
+            Next
+            VALIs = nuovi
+            VALIsInPagine()
+            Ricorda(nome)
+            MostraPagina(6)
+        Catch ex As Exception
+            txtStato.Text = String.Format(testi("msgErroreFile"), nome)
+        End Try
+    End Sub
+
+    Friend Sub SalvaFile(nome As String)
+        PagineInVALIs()
+        Dim dati As New IniParser.Model.IniData()
+        dati.Sections.AddSection(sezMain)
+        For r = 1 To dimVALIS - 1
+            dati(sezMain)(chiavi(r)) = VALIs(r).ToString()
+        Next
+        Try
+            Call New IniParser.FileIniDataParser().WriteFile(nome, dati)
+            Ricorda(nome)
+            txtStato.Text = String.Format(testi("msgSalvato"), nome)
+        Catch ex As Exception
+            txtStato.Text = String.Format(testi("msgErroreFile"), nome)
+        End Try
+    End Sub
+
+    Private Sub btnLoadFile_Click(sender As Object, e As EventArgs) Handles btnLoadFile.Click
+        Using dialogo As New OpenFileDialog With {.InitialDirectory = wkdir, .Filter = "INI|*.ini"}
+            If dialogo.ShowDialog() = DialogResult.OK Then CaricaFile(dialogo.FileName)
+        End Using
+    End Sub
+
+    Private Sub btnSaveCfgFile_Click(sender As Object, e As EventArgs) Handles btnSaveCfgFile.Click
+        Using dialogo As New SaveFileDialog With {.InitialDirectory = wkdir, .Filter = "INI|*.ini", .FileName = Path.GetFileName(inifile)}
+            If dialogo.ShowDialog() = DialogResult.OK Then SalvaFile(dialogo.FileName)
+        End Using
     End Sub
 
     Private Sub MostraPagina(n As Integer)

@@ -15,6 +15,11 @@ Public Class clsSeriale
         End Try
     End Function
 
+    Public Sub Imposta(baud As Integer, parita As Parity)
+        porta.BaudRate = baud
+        porta.Parity = parita
+    End Sub
+
     Public Sub Chiudi()
         If porta IsNot Nothing Then porta.Close()
         porta = Nothing
