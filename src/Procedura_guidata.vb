@@ -513,6 +513,77 @@ Partial Public Class Procedura_guidata
         txtStato.Text = testi(If(ScriviConfigurazione(pBar3), "msgInviato", "msgErroreScrittura"))
     End Sub
 
+    Private Sub btn_sendClone_Click(sender As Object, e As EventArgs) Handles btn_sendClone.Click
+        Dim indirizzo = mRtu.Indirizzo, baud = mCom.Baud, par = mCom.Parita
+        Dim valori() As Integer = Nothing
+        ra_addr = numAddrSendMult.Value
+        PagineInVALIs()
+        VALIs(1) = ra_addr
+        Dim riuscito = ScriviConfigurazione(pBarMult)
+        ra_tent = 0
+        While riuscito AndAlso ra_tent < 3 AndAlso Not mRtu.LeggiRegistri(1, 1, valori)
+            ra_tent += 1
+        End While
+        riuscito = riuscito AndAlso ra_tent < 3 AndAlso valori(0) = ra_addr
+        mCom.Imposta(baud, par)
+        mRtu.Indirizzo = indirizzo
+        If Not riuscito Then
+            txtStato.Text = testi("msgErroreScrittura")
+            Return
+        End If
+        ra_total += 1
+        Label162.Text = String.Format(testi("msgContati"), ra_total)
+        If ra_addr >= ra_addr_max Then
+            txtStato.Text = testi("msgUltimoIndirizzo")
+        Else
+            numAddrSendMult.Value = ra_addr + 1
+            txtStato.Text = String.Format(testi("msgClonato"), ra_addr)
+        End If
+    End Sub
+
+    Private Sub btnTestCfg_Click(sender As Object, e As EventArgs) Handles btnTestCfg.Click
+        Dim valori() As Integer = Nothing
+        mode = 3
+        If Not mRtu.LeggiRegistri(6, 1, valori) Then
+            txtStato.Text = testi("msgErroreLettura")
+            Return
+        End If
+        VALIs(6) = valori(0)
+        MostraPagina(13)
+        flag_test_configurazione = True
+        Timer3_Tick(Nothing, Nothing)
+        Timer3.Start()
+    End Sub
+
+    Private Function Decodifica(v() As Integer, i As Integer) As String
+        Dim alta = If(VALIs(6) = 0, v(i), v(i + 1))
+        Dim bassa = If(VALIs(6) = 0, v(i + 1), v(i))
+        Return BitConverter.ToSingle(BitConverter.GetBytes((alta << 16) Or bassa), 0).ToString("0.00")
+    End Function
+
+    Private Sub Timer3_Tick(sender As Object, e As EventArgs) Handles Timer3.Tick
+        Dim valori() As Integer = Nothing
+        If Not flag_test_configurazione Then
+            Return
+        ElseIf Not mRtu.LeggiRegistri(39, 17, valori) Then
+            Timer3.Stop()
+            flag_test_configurazione = False
+            txtStato.Text = testi("msgErroreLettura")
+        Else
+            Dim misure = {TextBoxMisuraFloat1, TextBoxMisuraFloat2, TextBoxMisuraFloat3, TextBoxMisuraFloat4}
+            Dim fili = {TextBoxResistenzaFilo1, TextBoxResistenzaFilo2, TextBoxResistenzaFilo3, TextBoxResistenzaFilo4}
+            Dim sensori = {PictureBoxGuastoSensore1, PictureBoxGuastoSensore2, PictureBoxGuastoSensore3, PictureBoxGuastoSensore4}
+            Dim canali = {PictureBoxGuastoCanale1, PictureBoxGuastoCanale2, PictureBoxGuastoCanale3, PictureBoxGuastoCanale4}
+            For n = 0 To 3
+                misure(n).Text = Decodifica(valori, 2 * n)
+                fili(n).Text = Decodifica(valori, 8 + 2 * n)
+                sensori(n).BackColor = If(((valori(16) >> n) And 1) = 1, Color.Red, Color.Green)
+                canali(n).BackColor = If(((valori(16) >> (n + 4)) And 1) = 1, Color.Red, Color.Green)
+            Next
+            pBarReading.Value = (pBarReading.Value + 1) Mod (pBarReading.Maximum + 1)
+        End If
+    End Sub
+
     Private Sub Ricorda(nome As String)
         inifile = nome
         wkdir = Path.GetDirectoryName(nome)
@@ -573,6 +644,8 @@ Partial Public Class Procedura_guidata
         btnTestCfg.Enabled = Not offline
         btnLoadStrum.Enabled = Not offline
         If n <> 2 Then Timer2.Stop()
+        If n <> 13 Then flag_test_configurazione = False
+        If n <> 13 Then Timer3.Stop()
     End Sub
 
     Private Shared ReadOnly bauds() As Integer = {9600, 19200, 38400, 57600}
@@ -685,6 +758,10 @@ Partial Public Class Procedura_guidata
     End Sub
 
     Private Sub btnSendMultipleStrum_Click(sender As Object, e As EventArgs) Handles btnSendMultipleStrum.Click
+        ra_addr_max = 247
+        ra_total = 0
+        numAddrSendMult.Value = NumericUpDownModbusNewAddr.Value
+        Label162.Text = String.Format(testi("msgContati"), ra_total)
         MostraPagina(12)
     End Sub
 

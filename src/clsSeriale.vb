@@ -2,10 +2,14 @@ Imports System.IO.Ports
 
 Public Class clsSeriale
     Private porta As SerialPort
+    Public Baud As Integer
+    Public Parita As Parity
 
     Public Function Apri(nome As String, baud As Integer, parita As Parity) As Boolean
         Chiudi()
         Try
+            Me.Baud = baud
+            Me.Parita = parita
             porta = New SerialPort(nome, baud, parita, 8, StopBits.One)
             porta.Open()
             Return True
@@ -16,6 +20,8 @@ Public Class clsSeriale
     End Function
 
     Public Sub Imposta(baud As Integer, parita As Parity)
+        Me.Baud = baud
+        Me.Parita = parita
         porta.BaudRate = baud
         porta.Parity = parita
     End Sub
