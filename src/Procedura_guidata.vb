@@ -346,15 +346,15 @@ Partial Public Class Procedura_guidata
     Friend WithEvents InformazioniToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents HelpToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ControllaAggiornamentoToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+
     Private testi As New Dictionary(Of String, String)
     Private ReadOnly cartella As String = Path.GetDirectoryName(GetType(Procedura_guidata).Assembly.Location)
     Friend ReadOnly versione As Version = GetType(Procedura_guidata).Assembly.GetName().Version
 
     Private Sub Procedura_guidata_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         tabs = {TabPage35, TabPage30, TabPage31, TabPage1, TabPage27, TabPage28, TabPage2, TabPage3, TabPage4, TabPage9, TabPage29, TabPage26, TabPage10, TabPage33}
-        Dim chiave = Registry.CurrentUser.CreateSubKey("Software\EasyZ4RTD2")
-        cult = chiave.GetValue("cult", "it")
-        wkdir = chiave.GetValue("wkdir", Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments))
+        cult = Impostazioni().GetValue("cult", "it")
+        wkdir = Impostazioni().GetValue("wkdir", Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments))
         For Each c In {ComboBoxTipo1, ComboBoxTipo2, ComboBoxTipo3, ComboBoxTipo4}
             c.Items.AddRange({"Pt100", "Pt500", "Pt1000", "Ni100", "Ni1000"})
         Next
@@ -393,7 +393,7 @@ Partial Public Class Procedura_guidata
         MostraPagina(0)
     End Sub
 
-    Friend Sub ApplicaLingua(lingua As String)
+    Private Sub ApplicaLingua(lingua As String)
         cult = lingua
         For Each riga In File.ReadAllLines(Path.Combine(cartella, "Lingue", lingua & ".txt"))
             Dim i = riga.IndexOf("="c)
@@ -587,7 +587,7 @@ Partial Public Class Procedura_guidata
     Private Sub Ricorda(nome As String)
         inifile = nome
         wkdir = Path.GetDirectoryName(nome)
-        Registry.CurrentUser.CreateSubKey("Software\EasyZ4RTD2").SetValue("wkdir", wkdir)
+        Impostazioni().SetValue("wkdir", wkdir)
     End Sub
 
     Friend Sub CaricaFile(nome As String)
@@ -763,6 +763,37 @@ Partial Public Class Procedura_guidata
         numAddrSendMult.Value = NumericUpDownModbusNewAddr.Value
         Label162.Text = String.Format(testi("msgContati"), ra_total)
         MostraPagina(12)
+    End Sub
+
+    Private Function Impostazioni() As RegistryKey
+        Return Registry.CurrentUser.CreateSubKey("Software\EasyZ4RTD2")
+    End Function
+
+    Private Sub CambiaLingua(lingua As String)
+        ApplicaLingua(lingua)
+        Impostazioni().SetValue("cult", lingua)
+    End Sub
+
+    Private Sub InformazioniToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles InformazioniToolStripMenuItem.Click
+        MessageBox.Show(String.Format(testi("msgInformazioni"), versione), Text)
+    End Sub
+
+    Private Sub btnHelp_Click(sender As Object, e As EventArgs) Handles btnHelp.Click, HelpToolStripMenuItem.Click
+        MessageBox.Show(testi("msgHelp"), Text)
+    End Sub
+
+    Friend Function EsitoAggiornamento(url As String) As String
+        Try
+            Dim ultima = New Version(New Net.WebClient().DownloadString(url).Trim())
+            Return String.Format(testi(If(ultima > versione, "msgNuovaVersione", "msgVersioneAttuale")), ultima, versione)
+        Catch ex As Exception
+            Return testi("msgNessunaVersione")
+        End Try
+    End Function
+
+    Private Sub ControllaAggiornamentoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ControllaAggiornamentoToolStripMenuItem.Click
+        Dim impostazioni = Configuration.ConfigurationManager.OpenExeConfiguration(GetType(Procedura_guidata).Assembly.Location).AppSettings
+        MessageBox.Show(EsitoAggiornamento(impostazioni.Settings("UrlAggiornamento").Value), Text)
     End Sub
 
     Private Sub EsciToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles EsciToolStripMenuItem.Click

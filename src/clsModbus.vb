@@ -19,9 +19,7 @@ Public Class clsModbus
         Return crc
     End Function
 
-    ''' <summary>
-    ''' Invia la richiesta con il CRC e restituisce la risposta valida, o Nothing.
-    ''' </summary>
+    ' Invia la richiesta con il CRC e restituisce la risposta valida, o Nothing.
     Private Function Scambia(richiesta As List(Of Byte), lunghezza As Integer) As Byte()
         Dim crc = Crc16(richiesta.ToArray(), richiesta.Count)
         richiesta.Add(crc And &HFF)

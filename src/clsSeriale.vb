@@ -36,9 +36,7 @@ Public Class clsSeriale
         porta.Write(dati, 0, dati.Length)
     End Sub
 
-    ''' <summary>
-    ''' Legge n byte entro timeout millisecondi; restituisce quelli arrivati.
-    ''' </summary>
+    ' Legge n byte entro timeout millisecondi; restituisce quelli arrivati.
     Public Function Leggi(n As Integer, timeout As Integer) As Byte()
         Dim dati(n - 1) As Byte
         Dim letti = 0

@@ -10,32 +10,25 @@ Public Class ConfigurazioneTest
     <Fact>
     Public Sub NuovaConfigurazioneOfflineFinisceAlSalvataggio()
         NuovaOffline()
+        Assert.False(f.btnTestCfg.Enabled)
+        Assert.False(f.btnLoadStrum.Enabled)
         Assert.Same(f.TabPage2, Pagina())
         Assert.Equal("Pt100", f.ComboBoxTipo1.Text)
         Assert.Equal(1, f.ComboBoxCompensazioneTerzoFilo4.SelectedIndex)
-        For Each atteso In {f.TabPage3, f.TabPage4, f.TabPage9, f.TabPage26}
-            f.btnAvanti.PerformClick()
-            Assert.Same(atteso, Pagina())
-        Next
-    End Sub
-
-    <Fact>
-    Public Sub IlValoreForzatoSiAbilitaSoloPerValoreForzato()
-        NuovaOffline()
+        f.btnAvanti.PerformClick()
         Assert.False(f.NumericUpDownForzaturaVal3.Enabled)
         f.ComboBoxComportamentoGuasto3.SelectedIndex = 2
         Assert.True(f.NumericUpDownForzaturaVal3.Enabled)
         f.ComboBoxComportamentoGuasto3.SelectedIndex = 1
         Assert.False(f.NumericUpDownForzaturaVal3.Enabled)
-    End Sub
-
-    <Fact>
-    Public Sub GliInterruttoriSeguonoIndirizzoEBaud()
-        NuovaOffline()
+        f.btnAvanti.PerformClick()
         f.NumericUpDownModbusNewAddr.Value = 5
         f.ComboBoxNewBaud.SelectedIndex = 2
+        f.btnAvanti.PerformClick()
         Dim interruttori = {f.picSwitchAddr1, f.picSwitchAddr2, f.picSwitchAddr3, f.picSwitchAddr4, f.picSwitchAddr5, f.picSwitchAddr6, f.picSwitchAddr7, f.picSwitchAddr8, f.picSwitchAddr9, f.picSwitchAddr10}
         Assert.Equal("1000000101", String.Concat(interruttori.Select(Function(p) If(p.BackColor = Drawing.Color.Black, "1", "0"))))
+        f.btnAvanti.PerformClick()
+        Assert.Same(f.TabPage26, Pagina())
     End Sub
 
     <Fact>

@@ -2,25 +2,17 @@ Public Class ConnessioneTest
     Inherits Procedura
 
     <Fact>
-    Public Sub LaRicercaAutomaticaTrovaLoStrumento()
+    Public Sub LaRicercaAutomaticaSiInterrompeETrovaLoStrumento()
         AvviaStrumento("5")
-        f.btnAvanti.PerformClick()
-        f.btnRicercaAut.PerformClick()
-        Assert.Same(f.TabPage31, Pagina())
-        Attendi(Function() Pagina() Is f.TabPage27, 60)
-        Assert.Contains("/dev/ttyUSB0", f.txtStato.Text)
-        Assert.Contains("9600", f.txtStato.Text)
-        Assert.Contains("indirizzo 5", f.txtStato.Text)
-        Assert.Contains("103", f.txtStato.Text)
-    End Sub
-
-    <Fact>
-    Public Sub LaRicercaSiInterrompe()
         f.btnAvanti.PerformClick()
         f.btnRicercaAut.PerformClick()
         f.btnStopRicAut.PerformClick()
         Assert.Same(f.TabPage30, Pagina())
         Assert.False(f.Timer2.Enabled)
+        f.btnRicercaAut.PerformClick()
+        Assert.Same(f.TabPage31, Pagina())
+        Attendi(Function() Pagina() Is f.TabPage27, 60)
+        Assert.Equal("Connesso: porta /dev/ttyUSB0, 9600 baud, parità Nessuna, indirizzo 5, firmware 103", f.txtStato.Text)
     End Sub
 
     <Fact>
@@ -33,15 +25,6 @@ Public Class ConnessioneTest
         f.btnAvanti.PerformClick()
         Assert.Same(f.TabPage27, Pagina())
         Assert.True(f.btnTestCfg.Enabled)
-    End Sub
-
-    <Fact>
-    Public Sub OfflineSpegneIComandiDelloStrumento()
-        f.btnAvanti.PerformClick()
-        f.btnOffline.PerformClick()
-        Assert.Same(f.TabPage27, Pagina())
-        Assert.False(f.btnTestCfg.Enabled)
-        Assert.False(f.btnLoadStrum.Enabled)
     End Sub
 
     <Fact>

@@ -43,6 +43,21 @@ Public Class Procedura
         f.btnAvanti.PerformClick()
     End Sub
 
+    Protected Function Messaggio(azione As Action) As String
+        Dim testo As String = Nothing
+        Dim chiudi As New Timer With {.Interval = 300}
+        AddHandler chiudi.Tick, Sub()
+                                    For Each finestra In Application.OpenForms.Cast(Of Form)().Where(Function(x) x IsNot f).ToArray()
+                                        testo = finestra.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(finestra)
+                                        finestra.Close()
+                                    Next
+                                End Sub
+        chiudi.Start()
+        azione()
+        chiudi.Stop()
+        Return testo
+    End Function
+
     Public Sub Dispose() Implements IDisposable.Dispose
         FermaStrumento()
         f.Close()
