@@ -637,6 +637,7 @@ Partial Public Class Procedura_guidata
 
     Private Sub MostraPagina(n As Integer)
         stato = n
+        TabControl1.Select()
         TabControl1.TabPages.Clear()
         TabControl1.TabPages.Add(tabs(n))
         btnIndietro.Enabled = n > 0

@@ -7,6 +7,7 @@ Public Class NavigazioneTest
         Assert.Contains(f.versione.ToString(), f.Label_versione.Text)
         f.btnAvanti.PerformClick()
         Assert.Same(f.TabPage30, Pagina())
+        f.btnRicercaMan.Focus()
         f.btnRicercaMan.PerformClick()
         Assert.Same(f.TabPage1, Pagina())
         f.btnIndietro.PerformClick()
