@@ -15,4 +15,10 @@ Public Class NavigazioneTest
         f.ButtonHome.PerformClick()
         Assert.Same(f.TabPage35, Pagina())
     End Sub
+
+    <Fact>
+    Public Sub EsciChiudeLaFinestra()
+        f.EsciToolStripMenuItem.PerformClick()
+        Assert.False(f.Visible)
+    End Sub
 End Class
