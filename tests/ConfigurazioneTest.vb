@@ -41,13 +41,8 @@ Public Class ConfigurazioneTest
         f.NumericUpDownForzaturaVal2.Value = -20
         f.NumericUpDownModbusNewAddr.Value = 7
         f.ComboBoxNewBaud.SelectedIndex = 1
-        For i = 1 To 4
-            f.btnAvanti.PerformClick()
-        Next
-        f.btnSendStrum.PerformClick()
+        InviaETornaAlMenu()
         Assert.StartsWith("Configurazione inviata", f.txtStato.Text)
-        f.btnAvanti.PerformClick()
-        f.ButtonTornaMenuCfg.PerformClick()
         f.btnNuovaCfg.PerformClick()
         Assert.Equal(0, f.ComboBoxTipo3.SelectedIndex)
         f.btnIndietro.PerformClick()

@@ -43,6 +43,15 @@ Public Class Procedura
         f.btnAvanti.PerformClick()
     End Sub
 
+    Protected Sub InviaETornaAlMenu()
+        For i = 1 To 4
+            f.btnAvanti.PerformClick()
+        Next
+        f.btnSendStrum.PerformClick()
+        f.btnAvanti.PerformClick()
+        f.ButtonTornaMenuCfg.PerformClick()
+    End Sub
+
     Protected Function Messaggio(azione As Action) As String
         Dim testo As String = Nothing
         Dim chiudi As New Timer With {.Interval = 300}

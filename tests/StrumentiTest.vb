@@ -21,12 +21,7 @@ Public Class StrumentiTest
             f.btnNuovaCfg.PerformClick()
             f.ComboBoxTipoFloatingPoint.SelectedIndex = 1
             f.NumericUpDownModbusNewAddr.Value = 5
-            For i = 1 To 4
-                f.btnAvanti.PerformClick()
-            Next
-            f.btnSendStrum.PerformClick()
-            f.btnAvanti.PerformClick()
-            f.ButtonTornaMenuCfg.PerformClick()
+            InviaETornaAlMenu()
         Next
     End Sub
 
