@@ -645,8 +645,10 @@ Partial Public Class Procedura_guidata
         btnTestCfg.Enabled = Not offline
         btnLoadStrum.Enabled = Not offline
         If n <> 2 Then Timer2.Stop()
-        If n <> 13 Then flag_test_configurazione = False
-        If n <> 13 Then Timer3.Stop()
+        If n <> 13 Then
+            flag_test_configurazione = False
+            Timer3.Stop()
+        End If
     End Sub
 
     Private Shared ReadOnly bauds() As Integer = {9600, 19200, 38400, 57600}
