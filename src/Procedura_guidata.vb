@@ -671,7 +671,7 @@ Partial Public Class Procedura_guidata
         ricautParity = 0
         ricautAddr = 1
         pBarRicercaAut.Value = 0
-        pBarRicercaAut.Maximum = Math.Max(1, ricautComs.Length * 4 * 3 * 247)
+        pBarRicercaAut.Maximum = Math.Max(1, ricautComs.Length * bauds.Length * parita.Length * 247)
         MostraPagina(2)
         Timer2.Start()
     End Sub
@@ -686,17 +686,17 @@ Partial Public Class Procedura_guidata
         Label106.Text = String.Format(testi("msgProva"), porta, bauds(ricautBaud), cmbModbusParity.Items(ricautParity), ricautAddr)
         If Not mCom.Apri(porta, bauds(ricautBaud), parita(ricautParity)) Then
             ricautAddr = 247
-            ricautParity = 2
-            ricautBaud = 3
+            ricautParity = parita.Length - 1
+            ricautBaud = bauds.Length - 1
         ElseIf Connetti(porta, ricautBaud, ricautParity, ricautAddr) Then
             MostraPagina(4)
             Return
         End If
         ricautAddr += 1
         If ricautAddr > 247 Then ricautAddr = 1 : ricautParity += 1
-        If ricautParity > 2 Then ricautParity = 0 : ricautBaud += 1
-        If ricautBaud > 3 Then ricautBaud = 0 : ricautIndCom += 1
-        pBarRicercaAut.Value = Math.Min(pBarRicercaAut.Maximum, ((ricautIndCom * 4 + ricautBaud) * 3 + ricautParity) * 247 + ricautAddr - 1)
+        If ricautParity >= parita.Length Then ricautParity = 0 : ricautBaud += 1
+        If ricautBaud >= bauds.Length Then ricautBaud = 0 : ricautIndCom += 1
+        pBarRicercaAut.Value = Math.Min(pBarRicercaAut.Maximum, ((ricautIndCom * bauds.Length + ricautBaud) * parita.Length + ricautParity) * 247 + ricautAddr - 1)
     End Sub
 
     Private Sub btnStopRicAut_Click(sender As Object, e As EventArgs) Handles btnStopRicAut.Click

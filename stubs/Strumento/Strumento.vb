@@ -45,7 +45,7 @@ Module Strumento
         Dim quanti = (CInt(t(4)) << 8) Or t(5)
         Dim r As New List(Of Byte) From {t(0), t(1)}
         If t(1) <> 3 AndAlso t(1) <> 16 Then Return Eccezione(r, 1)
-        If inizio + quanti > 56 Then Return Eccezione(r, 2)
+        If inizio + quanti > reg.Length Then Return Eccezione(r, 2)
         If t(1) = 16 Then
             For i = 0 To quanti - 1
                 reg(inizio + i) = (CInt(t(7 + 2 * i)) << 8) Or t(8 + 2 * i)
