@@ -19,17 +19,25 @@ Public Class clsModbus
         Return crc
     End Function
 
+    Public Shared Sub AggiungiCrc(dati As List(Of Byte))
+        Dim crc = Crc16(dati.ToArray(), dati.Count)
+        dati.Add(crc And &HFF)
+        dati.Add(crc >> 8)
+    End Sub
+
+    Public Shared Function CrcValido(dati() As Byte, n As Integer) As Boolean
+        Return Crc16(dati, n - 2) = (dati(n - 2) Or (CInt(dati(n - 1)) << 8))
+    End Function
+
     ' Invia la richiesta con il CRC e restituisce la risposta valida, o Nothing.
     Private Function Scambia(richiesta As List(Of Byte), lunghezza As Integer) As Byte()
-        Dim crc = Crc16(richiesta.ToArray(), richiesta.Count)
-        richiesta.Add(crc And &HFF)
-        richiesta.Add(crc >> 8)
+        AggiungiCrc(richiesta)
         com.Scrivi(richiesta.ToArray())
         Dim risposta = com.Leggi(5, Timeout)
         If risposta.Length < 5 OrElse risposta(0) <> Indirizzo OrElse risposta(1) <> richiesta(1) Then Return Nothing
         risposta = risposta.Concat(com.Leggi(lunghezza - 5, Timeout)).ToArray()
         If risposta.Length < lunghezza Then Return Nothing
-        If Crc16(risposta, lunghezza - 2) <> (risposta(lunghezza - 2) Or (CInt(risposta(lunghezza - 1)) << 8)) Then Return Nothing
+        If Not CrcValido(risposta, lunghezza) Then Return Nothing
         Return risposta
     End Function
 

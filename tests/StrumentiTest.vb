@@ -52,8 +52,7 @@ Public Class StrumentiTest
                                    falso.Read(t, 0, t.Length)
                                    If t(1) <> 16 Then Continue While
                                    Dim r = t.Take(6).ToList()
-                                   Dim crc = EasyZ4RTD2.clsModbus.Crc16(r.ToArray(), 6)
-                                   r.AddRange({CByte(crc And 255), CByte(crc >> 8)})
+                                   EasyZ4RTD2.clsModbus.AggiungiCrc(r)
                                    falso.Write(r.ToArray(), 0, 8)
                                End While
                            End Sub)

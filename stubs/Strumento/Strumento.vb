@@ -31,16 +31,14 @@ Module Strumento
             Loop
             Dim risposta = Rispondi(trama)
             If risposta Is Nothing Then Continue Do
-            Dim crc = clsModbus.Crc16(risposta.ToArray(), risposta.Count)
-            risposta.Add(crc And &HFF)
-            risposta.Add(crc >> 8)
+            clsModbus.AggiungiCrc(risposta)
             porta.Write(risposta.ToArray(), 0, risposta.Count)
         Loop
     End Sub
 
     Private Function Rispondi(t As List(Of Byte)) As List(Of Byte)
         If t.Count < 8 OrElse t(0) <> reg(1) Then Return Nothing
-        If clsModbus.Crc16(t.ToArray(), t.Count - 2) <> (t(t.Count - 2) Or (CInt(t(t.Count - 1)) << 8)) Then Return Nothing
+        If Not clsModbus.CrcValido(t.ToArray(), t.Count) Then Return Nothing
         Dim inizio = (CInt(t(2)) << 8) Or t(3)
         Dim quanti = (CInt(t(4)) << 8) Or t(5)
         Dim r As New List(Of Byte) From {t(0), t(1)}
